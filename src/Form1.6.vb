@@ -105,7 +105,7 @@ Partial Public Class Form1
 
         strInput = Me.fldmZipCodes.Text
         ' Line breaks become commas, so input codes may be separated by either one.
-        strInput = Replace(strInput, Chr(13) & Chr(10), ",")
+        strInput = Replace(Replace(strInput, Chr(13) & Chr(10), ","), Chr(10), ",")
 
         If Me.fldmExportSingle.Checked Then
             exportSingleCode = True
