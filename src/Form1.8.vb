@@ -207,9 +207,9 @@ Partial Public Class Form1
             MessageBox.Show("Missing From ZIP Code.")
         ElseIf Not isValidPostalCode(zipCode2) Then
             MessageBox.Show("Missing To ZIP Code.")
-        ElseIf (countryType1 = "US" Or countryType2 = "US") And connUSString = "" Then
+        ElseIf (countryType1 = "US" Or countryType2 = "US") And pathUSDatabase = "" Then
             MessageBox.Show("Cannot lookup US ZIP Codes. No US Database has been set. Please review your database settings.")
-        ElseIf (countryType1 = "CA" Or countryType2 = "CA") And connCAString = "" Then
+        ElseIf (countryType1 = "CA" Or countryType2 = "CA") And pathCADatabase = "" Then
             MessageBox.Show("Cannot lookup Canadian Postal Codes. No Canadian Database has been set. Please review your database settings.")
         Else
             ' Both connections are rebuilt on every click, even when only one country is used.
@@ -310,31 +310,112 @@ Partial Public Class Form1
             Dim distance2 As Decimal = FormatNumber(CDbl(DistanceCalc(dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2, "M")), 2, TriState.False, TriState.False)
             Dim distance As Decimal = FormatNumber(CDbl(DistanceCalc(dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2, "K")), 2, TriState.True, TriState.True, TriState.True)
 
-            ' Copies include the column headers, even when only some cells are selected.
-            DataGridView2.ClipboardCopyMode =
-    DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
-            Dim List As New DataTable("ZIPCodes")
-            List.Columns.Add("From ZIP", Type.GetType("System.String"))
-            List.Columns.Add("To ZIP", Type.GetType("System.String"))
-            List.Columns.Add("Distance (Miles)", Type.GetType("System.Decimal"))
-            List.Columns.Add("Distance (Km)", Type.GetType("System.Decimal"))
-
-            List.Rows.Add(zipCode1, zipCode2, distance2, distance)
-            ' Binding a new table replaces the previous result, so the grid only ever shows one
-            ' row.
-            Dim bs As New BindingSource
-            bs.DataSource = List
-            DataGridView2.DataSource = bs
-
-            ' These names must match the DataTable column names exactly. Columns(name) returns
-            ' Nothing otherwise, and setting Width on it then throws.
-            DataGridView2.Columns("From ZIP").Width = 80
-            DataGridView2.Columns("To ZIP").Width = 80
-            DataGridView2.Columns("Distance (Miles)").Width = 135
-            DataGridView2.Columns("Distance (Km)").Width = 135
-
-            DataGridView2.Update()
+            ShowDistances({New Object() {zipCode1, zipCode2, distance2, distance}})
         End If
     End Sub
+
+    ''' <summary>
+    ''' Shows one row per pair in DataGridView2: From ZIP, To ZIP, Distance (Miles) and Distance (Km).
+    ''' </summary>
+    Private Sub ShowDistances(ByVal rows As IEnumerable(Of Object()))
+        ' Copies include the column headers, even when only some cells are selected.
+        DataGridView2.ClipboardCopyMode =
+    DataGridViewClipboardCopyMode.EnableAlwaysIncludeHeaderText
+        Dim List As New DataTable("ZIPCodes")
+        List.Columns.Add("From ZIP", Type.GetType("System.String"))
+        List.Columns.Add("To ZIP", Type.GetType("System.String"))
+        List.Columns.Add("Distance (Miles)", Type.GetType("System.Decimal"))
+        List.Columns.Add("Distance (Km)", Type.GetType("System.Decimal"))
+
+        For Each row As Object() In rows
+            List.Rows.Add(row)
+        Next
+        ' Binding a new table replaces the previous result.
+        Dim bs As New BindingSource
+        bs.DataSource = List
+        DataGridView2.DataSource = bs
+
+        ' These names must match the DataTable column names exactly. Columns(name) returns
+        ' Nothing otherwise, and setting Width on it then throws.
+        DataGridView2.Columns("From ZIP").Width = 80
+        DataGridView2.Columns("To ZIP").Width = 80
+        DataGridView2.Columns("Distance (Miles)").Width = 135
+        DataGridView2.Columns("Distance (Km)").Width = 135
+
+        DataGridView2.Update()
+    End Sub
+
+    Private Sub btnDistanceMulti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDistanceMulti.Click
+        Dim dbType As String
+        If dbUSType = 3 Then
+            dbType = "ZipCodeDatabase_DELUXE_BUSINESS"
+        ElseIf dbUSType = 2 Then
+            dbType = "ZipCodeDatabase_DELUXE"
+        Else
+            dbType = "ZipCodeDatabase_STANDARD"
+        End If
+
+        Dim rows As New List(Of Object())
+        Dim dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2 As Decimal
+        ' One pair a line, "from,to". The demo fills the box with CRLF, a typed Enter may give LF.
+        Try
+            For Each line As String In Split(Replace(dcZips.Text, vbCrLf, vbLf), vbLf)
+                Dim zipCodes() As String = Split(line & ",", ",")
+                Dim zipCode1 As String = Trim(zipCodes(0))
+                Dim zipCode2 As String = Trim(zipCodes(1))
+                If Trim(line) = "" Then
+                ElseIf Not isValidPostalCode(zipCode1) Then
+                    MessageBox.Show("Missing From ZIP Code: " & line)
+                ElseIf Not isValidPostalCode(zipCode2) Then
+                    MessageBox.Show("Missing To ZIP Code: " & line)
+                ElseIf (PostalCodeType(zipCode1) = "US" Or PostalCodeType(zipCode2) = "US") And pathUSDatabase = "" Then
+                    MessageBox.Show("Cannot lookup US ZIP Codes. No US Database has been set. Please review your database settings.")
+                    Exit For
+                ElseIf (PostalCodeType(zipCode1) = "CA" Or PostalCodeType(zipCode2) = "CA") And pathCADatabase = "" Then
+                    MessageBox.Show("Cannot lookup Canadian Postal Codes. No Canadian Database has been set. Please review your database settings.")
+                    Exit For
+                ElseIf Not DistanceLookup(zipCode1, dbType, dbLatitude1, dbLongitude1) Then
+                    MessageBox.Show("From ZIP Code is Invalid: " & line)
+                ElseIf Not DistanceLookup(zipCode2, dbType, dbLatitude2, dbLongitude2) Then
+                    MessageBox.Show("To ZIP Code is Invalid: " & line)
+                Else
+                    ' Rounded as the Single Distance Calculator rounds them.
+                    rows.Add(New Object() {zipCode1, zipCode2,
+                        CDec(FormatNumber(CDbl(DistanceCalc(dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2, "M")), 2, TriState.False, TriState.False)),
+                        CDec(FormatNumber(CDbl(DistanceCalc(dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2, "K")), 2, TriState.True, TriState.True, TriState.True))})
+                End If
+            Next
+        Catch ex As OleDb.OleDbException
+            MessageBox.Show("Error getting ZIP Code data from the database. Stopping.")
+            Return
+        End Try
+        ShowDistances(rows)
+    End Sub
+
+    ''' <summary>
+    ''' Reads a code's latitude and longitude from its country's database. False when it is not there.
+    ''' </summary>
+    Private Function DistanceLookup(ByVal zipCode As String, ByVal dbType As String, ByRef latitude As Decimal, ByRef longitude As Decimal) As Boolean
+        Dim dbConnection As New OleDbConnection(connUSString)
+        Dim strSQL As String = "SELECT TOP 1 Latitude, Longitude FROM " & dbType & " WHERE ZipCode = ?"
+        If PostalCodeType(zipCode) = "CA" Then
+            dbConnection = New OleDbConnection(connCAString)
+            strSQL = "SELECT TOP 1 Latitude, Longitude FROM PostalCodeDatabase WHERE PostalCode = ?"
+        End If
+        Dim dbCmd As New OleDbCommand(strSQL, dbConnection)
+        dbCmd.Parameters.AddWithValue("@Code", zipCode)
+        Try
+            dbConnection.Open()
+            Dim dbReader As OleDbDataReader = dbCmd.ExecuteReader
+            DistanceLookup = dbReader.Read()
+            If DistanceLookup Then
+                latitude = CDbl(dbReader("Latitude"))
+                longitude = CDbl(dbReader("Longitude"))
+            End If
+            dbReader.Close()
+        Finally
+            dbConnection.Close()
+        End Try
+    End Function
 
 End Class

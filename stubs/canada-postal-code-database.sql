@@ -1,7 +1,8 @@
 -- Sample Canadian postal code data for the Jet stand-in: the table that Form1 reads, with sample
--- rows around Ottawa (real coordinates; the figures are samples) and two far away.
+-- rows around Ottawa (real coordinates; the figures are samples) and two far away. Jet compares text
+-- without regard to case, hence NOCASE.
 CREATE TABLE PostalCodeDatabase (
-    PostalCode TEXT NOT NULL, Latitude DOUBLE NOT NULL, Longitude DOUBLE NOT NULL, City TEXT NOT NULL,
+    PostalCode TEXT NOT NULL COLLATE NOCASE, Latitude DOUBLE NOT NULL, Longitude DOUBLE NOT NULL, City TEXT NOT NULL,
     Province TEXT NOT NULL, AreaCode TEXT NOT NULL, Population INTEGER NOT NULL, Dwellings INTEGER NOT NULL);
 
 INSERT INTO PostalCodeDatabase VALUES
