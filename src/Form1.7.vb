@@ -464,6 +464,10 @@ Partial Public Class Form1
     Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         CopyDataGrid()
     End Sub
+
+    Private Sub CopyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
+        CopyDataGrid()
+    End Sub
     ' END //////////////  EXPORT COPY
     ' START ///////////////   TOOL-STRIP
     ' Tool Strip Menu Functions
@@ -475,6 +479,19 @@ Partial Public Class Form1
 
     Private Sub TechnicalSupportToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TechnicalSupportToolStripMenuItem.Click
         System.Diagnostics.Process.Start("http://www.support.example/")
+    End Sub
+
+    Private Sub PurchaseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PurchaseToolStripMenuItem.Click, DemoLabel.LinkClicked
+        System.Diagnostics.Process.Start("http://www.support.example/purchase")
+    End Sub
+
+    Private Sub HowToVideoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HowToVideoToolStripMenuItem.Click
+        System.Diagnostics.Process.Start("http://www.support.example/how-to-video")
+    End Sub
+
+    Private Sub AboutTheDemoToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutTheDemoToolStripMenuItem.Click
+        MessageBox.Show("This demo runs on a trial database with sample data. Its sample codes are filled in on every tab." & vbCrLf & _
+            "The full database can be purchased from the Demo Version menu.")
     End Sub
 
     Private Sub CloseToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CloseToolStripMenuItem.Click
@@ -555,9 +572,10 @@ Partial Public Class Form1
 
             End If
         End If
-        ' SendKeys delivers Ctrl+C to whichever control has focus. With no cells selected the grid
-        ' is not focused, so the keystroke may go elsewhere.
-        SendKeys.Send("^C")
+        ' What the grid's own Ctrl+C copies: the selected cells with their header text. With no cells
+        ' selected there is nothing to copy.
+        Dim content As DataObject = DataGridView1.GetClipboardContent()
+        If content IsNot Nothing Then Clipboard.SetDataObject(content)
 
         Return True
     End Function

@@ -192,9 +192,10 @@ Partial Public Class Form1
                 DataGridView2.Focus()
             End If
         End If
-        ' Ctrl+C goes to whichever control has focus. The header text is included because of the
+        ' What the grid's own Ctrl+C copies: the selected cells, with the header text because of the
         ' ClipboardCopyMode set when results are shown.
-        SendKeys.Send("^C")
+        Dim content As DataObject = DataGridView2.GetClipboardContent()
+        If content IsNot Nothing Then Clipboard.SetDataObject(content)
     End Sub
 
     Private Sub btnDistanceSingle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDistanceSingle.Click
