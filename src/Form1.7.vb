@@ -461,11 +461,7 @@ Partial Public Class Form1
         TabControl1.SelectedTab = TabPage3
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        CopyDataGrid()
-    End Sub
-
-    Private Sub CopyToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CopyToolStripMenuItem.Click
+    Private Sub ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click, CopyToolStripMenuItem.Click
         CopyDataGrid()
     End Sub
     ' END //////////////  EXPORT COPY
