@@ -3,8 +3,8 @@ Imports System.IO
 Public Class ExportTests
 
     ''' <summary>Generates with the options set, waits for the worker and returns the files written.</summary>
-    Private Shared Function Generate(ByVal driver As FormDriver, ByVal codes As String, Optional ByVal folder As String = Nothing) As String()
-        folder = If(folder, Directory.CreateDirectory(Path.Combine(SampleData.Folder, Guid.NewGuid().ToString())).FullName)
+    Private Shared Function Generate(ByVal driver As FormDriver, ByVal codes As String) As String()
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(SampleData.Folder, Guid.NewGuid().ToString())).FullName
         driver.Form.TabControl1.SelectedTab = driver.Form.TabPage2
         driver.Form.fldmZipCodes.Text = codes
         driver.Form.fldmMilesLow.Text = "0"
@@ -12,7 +12,7 @@ Public Class ExportTests
         driver.Form.fldmExportDir.Text = folder
         driver.Form.btnmGenerate.PerformClick()
         driver.WaitFor(Function() Not driver.Form.BackgroundWorkerMultiple.IsBusy)
-        Return If(Directory.Exists(folder), Directory.GetFiles(folder).OrderBy(Function(name) name).ToArray(), {})
+        Return Directory.GetFiles(folder).OrderBy(Function(name) name).ToArray()
     End Function
 
     <Fact>
