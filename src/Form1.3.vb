@@ -31,7 +31,7 @@ Partial Public Class Form1
     End Function
 
     'This function adds/subtracts miles from a lat/long to create a range for searching
-    Public Function DistanceRange(ByVal varLatitude As Object, ByVal varLongitude As Object, ByVal varMiles As Object, ByVal LatRange As Object, ByVal LongRange As Object)
+    Public Function DistanceRange(ByVal varLatitude As Object, ByVal varLongitude As Object, ByVal varMiles As Object, ByRef LatRange As Object, ByRef LongRange As Object)
         Dim varKilometers As Decimal
         Dim varLatitudenew As Decimal
         Dim varLongitudenew As Decimal

@@ -129,6 +129,9 @@ Partial Public Class Form1
                 End While
             Else
                 MessageBox.Show("ZIP/Postal Code does not exist.")
+                reader.Close()
+                command.Dispose()
+                conn.Dispose()
                 Exit Sub
             End If
         Catch ex As OleDbException
@@ -258,17 +261,17 @@ Partial Public Class Form1
             End If
 
 
-            ' The center and the offsets are written into the SQL text as literals, using the
-            ' default string form of each Decimal.
+            ' The center and the offsets are written into the SQL text as literals by Str, which
+            ' writes a point as the decimal separator whatever the locale.
             SQLQuery = SQLQuery & " AND ("
-            SQLQuery = SQLQuery & "Longitude <= (" & centerLongitude & " + " & RangeLongitude & ")"
+            SQLQuery = SQLQuery & "Longitude <= (" & Str(centerLongitude) & " + " & Str(RangeLongitude) & ")"
             SQLQuery = SQLQuery & " AND "
-            SQLQuery = SQLQuery & "Longitude >= (" & centerLongitude & " - " & RangeLongitude & ")"
+            SQLQuery = SQLQuery & "Longitude >= (" & Str(centerLongitude) & " - " & Str(RangeLongitude) & ")"
             SQLQuery = SQLQuery & ")"
             SQLQuery = SQLQuery & " AND ("
-            SQLQuery = SQLQuery & "Latitude <= (" & centerLatitude & " + " & RangeLatitude & ")"
+            SQLQuery = SQLQuery & "Latitude <= (" & Str(centerLatitude) & " + " & Str(RangeLatitude) & ")"
             SQLQuery = SQLQuery & " AND "
-            SQLQuery = SQLQuery & "Latitude >= (" & centerLatitude & " - " & RangeLatitude & ")"
+            SQLQuery = SQLQuery & "Latitude >= (" & Str(centerLatitude) & " - " & Str(RangeLatitude) & ")"
             SQLQuery = SQLQuery & ")"
             ' Rows whose latitude or longitude is stored as zero never reach the distance check.
             SQLQuery = SQLQuery & " AND Longitude <> 0"
@@ -276,11 +279,13 @@ Partial Public Class Form1
             ' Sorting by code keeps each database's rows in code order. US rows come before
             ' Canadian rows because the US search runs first.
             SQLQuery = SQLQuery & " ORDER BY ZipCode ASC"
+            reader.Close()
+            conn.Close()
             conn = New OleDbConnection(connStringUSType)
             command = New OleDbCommand(SQLQuery, conn)
             command.CommandType = CommandType.Text
-            ' An OleDbException raised in this block is caught and ignored. Rows already added
-            ' stay in the table, and the Canadian search still runs.
+            ' An OleDbException raised in this block is caught and shown. Rows already added stay
+            ' in the table, and the Canadian search still runs.
             Try
                 conn.Open()
                 reader = command.ExecuteReader
@@ -453,6 +458,7 @@ Partial Public Class Form1
 
                 End If
             Catch ex As OleDbException
+                MessageBox.Show("Error getting US ZIP Code radius data from the database.")
             Finally
 
             End Try
@@ -476,18 +482,20 @@ Partial Public Class Form1
                     "WHERE PostalCode <> ''"
             End If
             SQLQuery = SQLQuery & " AND ("
-            SQLQuery = SQLQuery & "Longitude <= (" & centerLongitude & " + " & RangeLongitude & ")"
+            SQLQuery = SQLQuery & "Longitude <= (" & Str(centerLongitude) & " + " & Str(RangeLongitude) & ")"
             SQLQuery = SQLQuery & " AND "
-            SQLQuery = SQLQuery & "Longitude >= (" & centerLongitude & " - " & RangeLongitude & ")"
+            SQLQuery = SQLQuery & "Longitude >= (" & Str(centerLongitude) & " - " & Str(RangeLongitude) & ")"
             SQLQuery = SQLQuery & ")"
             SQLQuery = SQLQuery & " AND ("
-            SQLQuery = SQLQuery & "Latitude <= (" & centerLatitude & " + " & RangeLatitude & ")"
+            SQLQuery = SQLQuery & "Latitude <= (" & Str(centerLatitude) & " + " & Str(RangeLatitude) & ")"
             SQLQuery = SQLQuery & " AND "
-            SQLQuery = SQLQuery & "Latitude >= (" & centerLatitude & " - " & RangeLatitude & ")"
+            SQLQuery = SQLQuery & "Latitude >= (" & Str(centerLatitude) & " - " & Str(RangeLatitude) & ")"
             SQLQuery = SQLQuery & ")"
             SQLQuery = SQLQuery & " AND Longitude <> 0"
             SQLQuery = SQLQuery & " AND Latitude <> 0"
             SQLQuery = SQLQuery & " ORDER BY PostalCode ASC"
+            reader.Close()
+            conn.Close()
             conn = New OleDbConnection(connString)
             command = New OleDbCommand(SQLQuery, conn)
             command.CommandType = CommandType.Text
@@ -542,9 +550,8 @@ Partial Public Class Form1
                         currentGrowthIncreasePercentage = 0
                         thisDistance = CDec(CDbl("0" & DistanceCalc(centerLatitude, centerLongitude, currentLatitude, currentLongitude, "M")))
                         If thisDistance >= LowMiles And thisDistance <= HighMiles Then
-                            ' Every Canadian row in range is counted toward the divisor for the
-                            ' averages. There is no classification filter here.
-                            icount = icount + 1
+                            ' Canadian rows add nothing to the averaged figures, so they are not
+                            ' counted toward the divisor for the averages either.
                             ' The trailing comma is part of the search so that each match lines up
                             ' with a whole stored entry rather than part of a longer run of text.
                             If InStr(1, countedPrefixes, currentCounty2 & ",") = 0 Then
@@ -591,6 +598,7 @@ Partial Public Class Form1
                 End If
 
             Catch ex As OleDbException
+                MessageBox.Show("Error getting CA Postal Code radius data from the database.")
             Finally
 
             End Try

@@ -44,8 +44,10 @@ Partial Public Class Form1
 
             ' Assigning Text raises TextChanged again. The formatted value, e.g. "1234" to
             ' "1,234", still passes IsNumeric and formats to itself, so the second pass changes
-            ' nothing. The last argument turns on digit grouping.
+            ' nothing. The last argument turns on digit grouping. The caret goes back to the end,
+            ' where typing goes on.
             fldmPopulationHigh.Text = FormatNumber(fldmPopulationHigh.Text, 0, TriState.True, TriState.False, TriState.True)
+            fldmPopulationHigh.SelectionStart = fldmPopulationHigh.Text.Length
 
         End If
 
@@ -63,6 +65,7 @@ Partial Public Class Form1
 
             ' Same rules as the high-value field.
             fldmPopulationLow.Text = FormatNumber(fldmPopulationLow.Text, 0, TriState.True, TriState.False, TriState.True)
+            fldmPopulationLow.SelectionStart = fldmPopulationLow.Text.Length
 
         End If
 

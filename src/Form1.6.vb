@@ -390,15 +390,15 @@ Partial Public Class Form1
                             results = results & " AND City = CityAliasName"
 
                             results = results & " AND ("
-                            results = results & "Longitude <= (" & workingLong & " + " & distLong & ")"
+                            results = results & "Longitude <= (" & Conversion.Str(workingLong) & " + " & Conversion.Str(distLong) & ")"
                             results = results & " AND "
-                            results = results & "Longitude >= (" & workingLong & " - " & distLong & ")"
+                            results = results & "Longitude >= (" & Conversion.Str(workingLong) & " - " & Conversion.Str(distLong) & ")"
                             results = results & ")"
 
                             results = results & " AND ("
-                            results = results & "Latitude <= (" & workingLat & " + " & distLat & ")"
+                            results = results & "Latitude <= (" & Conversion.Str(workingLat) & " + " & Conversion.Str(distLat) & ")"
                             results = results & " AND "
-                            results = results & "Latitude >= (" & workingLat & " - " & distLat & ")"
+                            results = results & "Latitude >= (" & Conversion.Str(workingLat) & " - " & Conversion.Str(distLat) & ")"
                             results = results & ")"
                             ' Rows stored with a zero coordinate are left out, so they never
                             ' produce a distance measured from 0,0.
@@ -644,6 +644,7 @@ Partial Public Class Form1
                                 ' errors.
                                 Call Me.updateStatus(" [ERROR in US Radius Query] " & results, False)
                             Finally
+                                connRadius.Close()
                             End Try
                         End If
 
@@ -655,15 +656,15 @@ Partial Public Class Form1
                             ' Canadian codes ignore the population bounds.
                             results = "SELECT DISTINCT Latitude, Longitude, PostalCode AS ZipCode, City, Province AS State, AreaCode FROM PostalCodeDatabase WHERE PostalCode <> ''"
                             results = results & " AND ("
-                            results = results & "Longitude <= (" & workingLong & " + " & distLong & ")"
+                            results = results & "Longitude <= (" & Conversion.Str(workingLong) & " + " & Conversion.Str(distLong) & ")"
                             results = results & " AND "
-                            results = results & "Longitude >= (" & workingLong & " - " & distLong & ")"
+                            results = results & "Longitude >= (" & Conversion.Str(workingLong) & " - " & Conversion.Str(distLong) & ")"
                             results = results & ")"
 
                             results = results & " AND ("
-                            results = results & "Latitude <= (" & workingLat & " + " & distLat & ")"
+                            results = results & "Latitude <= (" & Conversion.Str(workingLat) & " + " & Conversion.Str(distLat) & ")"
                             results = results & " AND "
-                            results = results & "Latitude >= (" & workingLat & " - " & distLat & ")"
+                            results = results & "Latitude >= (" & Conversion.Str(workingLat) & " - " & Conversion.Str(distLat) & ")"
                             results = results & ")"
                             results = results & " AND Longitude <> 0"
                             results = results & " AND Latitude <> 0"
@@ -807,6 +808,7 @@ Partial Public Class Form1
                             Catch exORS As OleDbException
                                 Call Me.updateStatus(" [ERROR in CA Radius Query] ", False)
                             Finally
+                                connRadius.Close()
                             End Try
                         End If
                         Call Me.updateStatus(" --> Done", False)

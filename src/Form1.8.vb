@@ -29,19 +29,20 @@ Partial Public Class Form1
     End Function
 
     Function writeDataNew(ByVal filepath, ByVal data)
-        Dim stream As New FileStream(filepath, FileMode.Append)
+        Dim stream As FileStream
         Try
             Dim enc As System.Text.Encoding = System.Text.Encoding.ASCII
             Dim intLength As Integer = enc.GetBytes(data).Length
             Dim aByte(intLength) As Byte
             aByte = enc.GetBytes(data)
-            stream = File.OpenWrite(filepath)
+            stream = New FileStream(filepath, FileMode.Append)
             For n As Long = 0 To intLength - 1
 
                 stream.WriteByte(aByte(n))
             Next
             stream.Close()
         Catch ex As IOException
+            Return False
         End Try
         Return True
     End Function

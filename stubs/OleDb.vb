@@ -20,6 +20,9 @@ Namespace Global.System.Data.OleDb
         Implements IDisposable
 
         Friend ReadOnly Inner As SqliteConnection
+        ' Jet's Close frees the file at once. SQLite keeps it open until every command and reader on
+        ' the connection is disposed, so Close disposes them.
+        Friend ReadOnly CommandsAndReaders As New List(Of IDisposable)
 
         Public Sub New(ByVal connectionString As String)
             ' Form1 builds paths with backslashes, which the native SQLite library does not map.
@@ -39,10 +42,15 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Sub Close()
+            For Each item As IDisposable In CommandsAndReaders
+                item.Dispose()
+            Next
+            CommandsAndReaders.Clear()
             Inner.Close()
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
+            Close()
             Inner.Dispose()
         End Sub
     End Class
@@ -64,6 +72,7 @@ Namespace Global.System.Data.OleDb
         Implements IDisposable
 
         Private ReadOnly inner As SqliteCommand
+        Private ReadOnly connection As OleDbConnection
         Public ReadOnly Parameters As OleDbParameterCollection
 
         Public Sub New(ByVal sql As String, ByVal connection As OleDbConnection)
@@ -73,6 +82,8 @@ Namespace Global.System.Data.OleDb
                 sql = "SELECT " & sql.Substring(top.Length) & " LIMIT " & top.Groups(1).Value
             End If
             inner = New SqliteCommand(sql, connection.Inner)
+            Me.connection = connection
+            connection.CommandsAndReaders.Add(inner)
             Parameters = New OleDbParameterCollection(inner.Parameters)
         End Sub
 
@@ -90,7 +101,9 @@ Namespace Global.System.Data.OleDb
 
         Public Function ExecuteReader() As OleDbDataReader
             Try
-                Return New OleDbDataReader(inner.ExecuteReader())
+                Dim reader As SqliteDataReader = inner.ExecuteReader()
+                connection.CommandsAndReaders.Add(reader)
+                Return New OleDbDataReader(reader)
             Catch ex As SqliteException
                 Throw New OleDbException(ex)
             End Try

@@ -35,6 +35,15 @@ Public Class DistanceTests
     End Sub
 
     <Fact>
+    Public Sub DistanceRangeFillsTheRangesItIsGiven()
+        Using form As New ZipCodeRadiusFinder.Form1
+            Dim latRange As Object = Nothing, longRange As Object = Nothing
+            Assert.True(form.DistanceRange(32.4125, -80.6877, 50, latRange, longRange))
+            Assert.Equal({CDbl(form.DistanceRangeLat(32.4125, -80.6877, 50)), CDbl(form.DistanceRangeLong(32.4125, -80.6877, 50))}, {latRange, longRange})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ErrorPathsGiveTheirMessages()
         Using driver As New FormDriver(SampleData.USDatabase)
             driver.Form.TabControl1.SelectedTab = driver.Form.TabPage4

@@ -41,6 +41,7 @@ Public Class ExportTests
             Assert.Contains("2.) Working on: K1A 0B1   --> Done", status)
             Assert.Contains("All Work Completed" & vbCrLf & "File Name: " & Path.GetFileName(files.Single()), status)
             Assert.Equal(0, driver.Form.ProgressBar1.Value)
+            Assert.Equal({0, 0}, {SampleData.USDatabase, SampleData.CADatabase}.Select(AddressOf FormDriver.OpenHandles))
         End Using
     End Sub
 
@@ -73,7 +74,15 @@ Public Class ExportTests
         Using driver As New FormDriver(SampleData.USDatabase)
             driver.Form.fldmZIPOnly.Checked = True
             driver.Form.fldmHeadingsDocument.Checked = False
-            Assert.Equal({"ZIP Code", "29904", "29906", "29914", "29941", "29945", ""}, File.ReadAllLines(Generate(driver, "29941").Single()))
+            Dim lines = {"ZIP Code", "29904", "29906", "29914", "29941", "29945", ""}
+            Assert.Equal(lines, File.ReadAllLines(Generate(driver, "29941").Single()))
+            ' Where the decimal separator is a comma, the coordinates in the SQL keep their point.
+            Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                Assert.Equal(lines, File.ReadAllLines(Generate(driver, "29941").Single()))
+            Finally
+                Globalization.CultureInfo.DefaultThreadCurrentCulture = Nothing
+            End Try
         End Using
     End Sub
 
@@ -84,6 +93,30 @@ Public Class ExportTests
             Assert.Contains("1.) Working on: 29941  --> Done", driver.Form.StatusBox.Text)
             Assert.Contains("2.) Working on: 29914  --> Done", driver.Form.StatusBox.Text)
             Assert.Contains("3.) Working on: 29920  --> Done", driver.Form.StatusBox.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PopulationBoxesKeepTypedDigitsInOrder()
+        Using driver As New FormDriver
+            For Each box In {driver.Form.fldmPopulationLow, driver.Form.fldmPopulationHigh}
+                box.Text = ""
+                For Each digit As Char In "12345"
+                    box.SelectedText = digit
+                Next
+                Assert.Equal("12,345", box.Text)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WriteDataNewAppendsAndReportsAFailure()
+        Using form As New ZipCodeRadiusFinder.Form1
+            Dim file As String = Path.Combine(SampleData.Folder, Guid.NewGuid().ToString() & ".csv")
+            Assert.True(form.writeDataNew(file, "29902,"))
+            Assert.True(form.writeDataNew(file, "29941"))
+            Assert.Equal("29902,29941", IO.File.ReadAllText(file))
+            Assert.False(form.writeDataNew(Path.Combine(SampleData.Folder, "none", "codes.csv"), "29902"))
         End Using
     End Sub
 

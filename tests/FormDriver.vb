@@ -75,6 +75,11 @@ Friend NotInheritable Class FormDriver
         Next
     End Sub
 
+    ''' <summary>How many of this process's open files are the one given, read from Linux's /proc.</summary>
+    Friend Shared Function OpenHandles(ByVal file As String) As Integer
+        Return Directory.GetFiles("/proc/self/fd").Count(Function(fd) New Mono.Unix.UnixSymbolicLinkInfo(fd).ContentsPath = file)
+    End Function
+
     ''' <summary>Pumps the form's events until the condition holds, for at most ten seconds.</summary>
     Friend Sub WaitFor(ByVal condition As Func(Of Boolean))
         Dim watch = Diagnostics.Stopwatch.StartNew()

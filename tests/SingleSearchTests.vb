@@ -22,6 +22,15 @@ Public Class SingleSearchTests
             Assert.Equal({"Beaufort", "SC", "843", "Beaufort", "US"}, {"City", "State", "Area Code", "County", "Country"}.Select(Function(name) CStr(rows(1).Cells(name).Value)))
             Assert.True(driver.Form.LinkLabel1.Visible)
             Assert.Empty(driver.Messages)
+            Assert.Equal({0, 0}, {SampleData.USDatabase, SampleData.CADatabase}.Select(AddressOf FormDriver.OpenHandles))
+            ' Where the decimal separator is a comma, the coordinates in the SQL keep their point.
+            Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            Try
+                Assert.Equal(12, Search(driver, "29902", "0", "50").Count)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
         End Using
     End Sub
 
@@ -38,7 +47,7 @@ Public Class SingleSearchTests
 
     <Fact>
     Public Sub ShowBoxesAddTheirColumnsAndATotalsRow()
-        Using driver As New FormDriver(SampleData.USDatabase)
+        Using driver As New FormDriver(SampleData.USDatabase, SampleData.CADatabase)
             driver.Form.cbShowPopulation.Checked = True
             driver.Form.cbShowDemographics.Checked = True
             driver.Form.cbShowBusiness.Checked = True
@@ -47,9 +56,12 @@ Public Class SingleSearchTests
             Dim totals = rows.Last()
             Assert.Equal(" Totals:", totals.Cells("County").Value)
             ' 29904 is a PO box ZIP (classification P): it is summed but not counted for the averages.
-            ' 29904 is a PO box ZIP (classification P): it is summed but not counted for the averages.
             Assert.Equal({58800D, 23000D, 2.54D, 176000D, 2330D}, {"Population", "Households Per ZIP Code", "Persons Per Household", "Average House Value", "# Business'"}.Select(Function(name) CDec(totals.Cells(name).Value)))
             Assert.Equal({24000D, 8900D, 34D}, {"Population", "Households Per ZIP Code", "Median Age"}.Select(Function(name) CDec(rows(2).Cells(name).Value)))
+            ' Toronto, within 800 miles, has no household figures and leaves the averages of the 13 US codes alone.
+            rows = Search(driver, "29902", "0", "800")
+            Assert.Equal("M5V 3L9", rows(rows.Count - 2).Cells("ZIP Code").Value)
+            Assert.Equal(2.38D, CDec(rows.Last().Cells("Persons Per Household").Value))
         End Using
     End Sub
 
