@@ -389,6 +389,8 @@ Partial Public Class Form1
                             ' repeat the ZIP.
                             results = results & " AND City = CityAliasName"
 
+                            ' Str writes a point as the decimal separator whatever the locale. It is
+                            ' named in full because the local str hides it.
                             results = results & " AND ("
                             results = results & "Longitude <= (" & Conversion.Str(workingLong) & " + " & Conversion.Str(distLong) & ")"
                             results = results & " AND "
