@@ -105,7 +105,7 @@ Partial Public Class Form1
 
         strInput = Me.fldmZipCodes.Text
         ' Line breaks become commas, so input codes may be separated by either one.
-        strInput = Replace(Replace(strInput, Chr(13) & Chr(10), ","), Chr(10), ",")
+        strInput = Replace(Replace(strInput, vbCrLf, ","), vbLf, ",")
 
         If Me.fldmExportSingle.Checked Then
             exportSingleCode = True
@@ -202,13 +202,13 @@ Partial Public Class Form1
                 oStreamWriter.Close()
                 file = Nothing
             Catch ex As Exception
-                MessageBox.Show("Error creating Output File." & Chr(13) & Chr(10) & ex.ToString)
+                MessageBox.Show("Error creating Output File." & vbCrLf & ex.ToString)
             End Try
         End If
 
-        Call Me.updateStatus("===================================================" & Chr(13) & Chr(10), False)
-        Call Me.updateStatus("Processing " & strZipsList.Length & " ZIP Codes. Please wait as this process can take several minutes or an hour to complete depending on number of ZIP Codes and Radius." & Chr(13) & Chr(10), False)
-        Call Me.updateStatus("===================================================" & Chr(13) & Chr(10) & Chr(13) & Chr(10), False)
+        Call Me.updateStatus("===================================================" & vbCrLf, False)
+        Call Me.updateStatus("Processing " & strZipsList.Length & " ZIP Codes. Please wait as this process can take several minutes or an hour to complete depending on number of ZIP Codes and Radius." & vbCrLf, False)
+        Call Me.updateStatus("===================================================" & vbCrLf & vbCrLf, False)
 
         For x = 0 To strZipsList.Length - 1
             str = ""
@@ -250,7 +250,7 @@ Partial Public Class Form1
                     Catch exfc As Exception
                     End Try
                 Catch ex As Exception
-                    MessageBox.Show("Error creating Output File." & Chr(13) & Chr(10) & ex.ToString)
+                    MessageBox.Show("Error creating Output File." & vbCrLf & ex.ToString)
                 End Try
 
             Else
@@ -263,7 +263,7 @@ Partial Public Class Form1
             If exportDocumentCode Then
                 ' In single-file mode each section after the first is preceded by a blank line.
                 If exportSingleCode And x > 0 Then
-                    str = str & Chr(13) & Chr(10)
+                    str = str & vbCrLf
                 End If
                 str = str & x + 1 & ".)" & " ZIP Codes Within " & miles_low & " and " & miles_high & " Miles of " & tmpPostalCode
                 If doPopulation And pop_low > -1 Then
@@ -272,7 +272,7 @@ Partial Public Class Form1
                 If doPopulation And pop_high > -1 Then
                     str = str & " And Population <= " & pop_high
                 End If
-                str = str & Chr(13) & Chr(10)
+                str = str & vbCrLf
             End If
 
             If exportDataCode Then
@@ -280,7 +280,7 @@ Partial Public Class Form1
                 ' column. Directory mode always uses the full heading, matching the full rows
                 ' written there.
                 If exportSingleCode And exportZIPOnlyCode Then
-                    str = str & "ZIP Code" & Chr(13) & Chr(10)
+                    str = str & "ZIP Code" & vbCrLf
                 Else
                     If tmpPostalType = "CA" Then
                         str = str & "From ZIP Code,ZIP Code,City,State,Area Code,County,Country,Distance"
@@ -316,7 +316,7 @@ Partial Public Class Form1
                         str = str & ",Population Estimate"
                         str = str & ",Growth Rate"
                     End If
-                    str = str & Chr(13) & Chr(10)
+                    str = str & vbCrLf
                 End If
             End If
             If tmpPostalType = "CA" Then
@@ -637,7 +637,7 @@ Partial Public Class Form1
                                                     str = str & "," & tmpGrowth
                                                 End If
                                             End If
-                                            str = str & Chr(13) & Chr(10)
+                                            str = str & vbCrLf
                                         End If
                                     Loop
                                 End If
@@ -803,7 +803,7 @@ Partial Public Class Form1
                                                     str = str & ","
                                                 End If
                                             End If
-                                            str = str & Chr(13) & Chr(10)
+                                            str = str & vbCrLf
                                         End If
                                     Loop
                                 End If
@@ -827,7 +827,7 @@ Partial Public Class Form1
                 conn.close()
             End Try
 SkipFor:
-            Call Me.updateStatus(Chr(13) & Chr(10), False)
+            Call Me.updateStatus(vbCrLf, False)
 
             'log the results in the log and file as they are found along with messages for each zip.
             tmpString = str
@@ -839,10 +839,10 @@ SkipFor:
             Call Me.calculateProgress(strZipsList.Length, x + 1, -1, worker)
         Next
         conCMD = Nothing
-        Call Me.updateStatus(Chr(13) & Chr(10) & "===================================================" & Chr(13) & Chr(10), False)
-        Call Me.updateStatus("All Work Completed" & Chr(13) & Chr(10), False)
-        Call Me.updateStatus("File Name: " & filename & Chr(13) & Chr(10), False)
-        Call Me.updateStatus("===================================================" & Chr(13) & Chr(10), False)
+        Call Me.updateStatus(vbCrLf & "===================================================" & vbCrLf, False)
+        Call Me.updateStatus("All Work Completed" & vbCrLf, False)
+        Call Me.updateStatus("File Name: " & filename & vbCrLf, False)
+        Call Me.updateStatus("===================================================" & vbCrLf, False)
         ' Progress is reset to zero once all codes are done.
         Call Me.calculateProgress(0, 0, 0, worker)
     End Sub
