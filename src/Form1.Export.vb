@@ -27,7 +27,7 @@ Partial Public Class Form1
         Dim command As OleDbCommand
         Dim rsTmp As OleDbDataReader
         Dim readerRadius As OleDbDataReader
-        Dim results As String
+        Dim radiusSQL As String
 
         Dim tmpDist As Decimal
         Dim tmpPopulationEstimate As Integer
@@ -80,7 +80,7 @@ Partial Public Class Form1
         Dim exportDirectory As Object
         Dim countData As Integer
         Dim tmpString As String
-        Dim processCount As Integer
+        Dim populationInRange As Integer
         Dim tmpPostalCode As String
         Dim tmpPostalType As String
         Dim tmpZip As String
@@ -88,7 +88,7 @@ Partial Public Class Form1
         Dim tmpState As String
         Dim tmpCounty As String
         Dim tmpAreaCode As String
-        Dim tmpCompleteString As String
+        Dim tmpCountry As String
         Dim tmpDistLat As Decimal
         Dim tmpDistLong As Decimal
         Dim tmpDistExists As Boolean
@@ -340,9 +340,8 @@ Partial Public Class Form1
                     Do While rsTmp.Read()
                         workingLat = rsTmp.Item("Latitude")
                         workingLong = rsTmp.Item("Longitude")
-                        ' processCount is reset per center row and sums the population of rows
-                        ' within range.
-                        processCount = 0
+                        ' Reset per center row; sums the population of rows within range.
+                        populationInRange = 0
 
                         Try
                             ' On the first pass connRadius is still Nothing. The empty Catch
@@ -350,7 +349,7 @@ Partial Public Class Form1
                             connRadius.Dispose()       'close the connection (if it was open)
                         Catch exrs As Exception
                         End Try
-                        results = ""
+                        radiusSQL = ""
 
                         ' The rectangle is sized from miles_high only, so it must enclose the
                         ' whole search circle. Rows in its corners lie outside the circle; the
@@ -370,47 +369,47 @@ Partial Public Class Form1
                             ' column, which the population, demographic and business reads below
                             ' rely on.
                             If dbUSType = 1 Then
-                                results = "SELECT DISTINCT Latitude, Longitude, ZipCode, City, State, County, AreaCode FROM " & tableName & " WHERE ZipCode <> ''"
+                                radiusSQL = "SELECT DISTINCT Latitude, Longitude, ZipCode, City, State, County, AreaCode FROM " & tableName & " WHERE ZipCode <> ''"
                             ElseIf doPopulation Then
-                                results = "SELECT DISTINCT * FROM " & tableName & " WHERE ZipCode <> ''"
+                                radiusSQL = "SELECT DISTINCT * FROM " & tableName & " WHERE ZipCode <> ''"
                             Else
-                                results = "SELECT DISTINCT * FROM " & tableName & " WHERE ZipCode <> ''"
+                                radiusSQL = "SELECT DISTINCT * FROM " & tableName & " WHERE ZipCode <> ''"
                             End If
 
                             If pop_low > -1 And doPopulation Then
-                                results = results & " AND Population >= " & pop_low
+                                radiusSQL = radiusSQL & " AND Population >= " & pop_low
                             End If
                             If pop_high > -1 And doPopulation Then
-                                results = results & " AND Population <= " & pop_high
+                                radiusSQL = radiusSQL & " AND Population <= " & pop_high
                             End If
 
                             ' Rows whose City differs from CityAliasName are excluded. Without
                             ' this, DISTINCT * would return a separate row for each alias and
                             ' repeat the ZIP.
-                            results = results & " AND City = CityAliasName"
+                            radiusSQL = radiusSQL & " AND City = CityAliasName"
 
                             ' Str writes a point as the decimal separator whatever the locale. It is
                             ' named in full because the local str hides it.
-                            results = results & " AND ("
-                            results = results & "Longitude <= (" & Conversion.Str(workingLong) & " + " & Conversion.Str(distLong) & ")"
-                            results = results & " AND "
-                            results = results & "Longitude >= (" & Conversion.Str(workingLong) & " - " & Conversion.Str(distLong) & ")"
-                            results = results & ")"
+                            radiusSQL = radiusSQL & " AND ("
+                            radiusSQL = radiusSQL & "Longitude <= (" & Conversion.Str(workingLong) & " + " & Conversion.Str(distLong) & ")"
+                            radiusSQL = radiusSQL & " AND "
+                            radiusSQL = radiusSQL & "Longitude >= (" & Conversion.Str(workingLong) & " - " & Conversion.Str(distLong) & ")"
+                            radiusSQL = radiusSQL & ")"
 
-                            results = results & " AND ("
-                            results = results & "Latitude <= (" & Conversion.Str(workingLat) & " + " & Conversion.Str(distLat) & ")"
-                            results = results & " AND "
-                            results = results & "Latitude >= (" & Conversion.Str(workingLat) & " - " & Conversion.Str(distLat) & ")"
-                            results = results & ")"
+                            radiusSQL = radiusSQL & " AND ("
+                            radiusSQL = radiusSQL & "Latitude <= (" & Conversion.Str(workingLat) & " + " & Conversion.Str(distLat) & ")"
+                            radiusSQL = radiusSQL & " AND "
+                            radiusSQL = radiusSQL & "Latitude >= (" & Conversion.Str(workingLat) & " - " & Conversion.Str(distLat) & ")"
+                            radiusSQL = radiusSQL & ")"
                             ' Rows stored with a zero coordinate are left out, so they never
                             ' produce a distance measured from 0,0.
-                            results = results & " AND Longitude <> 0"
-                            results = results & " AND Latitude <> 0"
-                            results = results & " ORDER BY ZipCode ASC"
+                            radiusSQL = radiusSQL & " AND Longitude <> 0"
+                            radiusSQL = radiusSQL & " AND Latitude <> 0"
+                            radiusSQL = radiusSQL & " ORDER BY ZipCode ASC"
 
                             Call Me.updateStatus(" ", False)
 
-                            command = New OleDbCommand(results, connRadius)
+                            command = New OleDbCommand(radiusSQL, connRadius)
                             command.CommandType = CommandType.Text
                             ' Each radius query is allowed 60 seconds.
                             command.CommandTimeout = 60
@@ -430,7 +429,7 @@ Partial Public Class Form1
                                         tmpCity = readerRadius.Item("City")
                                         tmpState = readerRadius.Item("State")
                                         tmpCounty = readerRadius.Item("County")
-                                        tmpCompleteString = "US"
+                                        tmpCountry = "US"
                                         tmpAreaCode = readerRadius.Item("AreaCode")
 
                                         If doPopulation Then
@@ -521,7 +520,7 @@ Partial Public Class Form1
                                         ' alone decides.
                                         If (tmpDist >= miles_low And tmpDist <= miles_high) Or tmpDistExists Then
                                             countData = countData + 1
-                                            processCount = processCount + tmpDistPopulation
+                                            populationInRange = populationInRange + tmpDistPopulation
 
                                             ' tmpZIPList is filled once per run and never cleared
                                             ' inside the loop, so de-duplication spans all input
@@ -557,7 +556,7 @@ Partial Public Class Form1
                                                         str = str & "," & tmpState
                                                         str = str & "," & tmpAreaCode
                                                         str = str & "," & tmpCounty
-                                                        str = str & "," & tmpCompleteString
+                                                        str = str & "," & tmpCountry
                                                         ' Two decimals, a leading zero, no parentheses and
                                                         ' no digit grouping. Example: 1234.567 becomes
                                                         ' "1234.57" and 0.5 becomes "0.50". Grouping is off
@@ -605,7 +604,7 @@ Partial Public Class Form1
                                                 str = str & "," & tmpState
                                                 str = str & "," & tmpAreaCode
                                                 str = str & "," & tmpCounty
-                                                str = str & "," & tmpCompleteString
+                                                str = str & "," & tmpCountry
                                                 str = str & "," & FormatNumber(tmpDist, 2, TriState.True, TriState.False, TriState.False)
 
                                                 If doPopulation Then
@@ -644,7 +643,7 @@ Partial Public Class Form1
                             Catch exORS As OleDbException
                                 ' The failing SQL text is shown in the status log for US query
                                 ' errors.
-                                Call Me.updateStatus(" [ERROR in US Radius Query] " & results, False)
+                                Call Me.updateStatus(" [ERROR in US Radius Query] " & radiusSQL, False)
                             Finally
                                 connRadius.Close()
                             End Try
@@ -656,25 +655,25 @@ Partial Public Class Form1
                             ' the reading code below can use ZipCode and State. County and
                             ' population are not selected, and no population filter is added, so
                             ' Canadian codes ignore the population bounds.
-                            results = "SELECT DISTINCT Latitude, Longitude, PostalCode AS ZipCode, City, Province AS State, AreaCode FROM PostalCodeDatabase WHERE PostalCode <> ''"
-                            results = results & " AND ("
-                            results = results & "Longitude <= (" & Conversion.Str(workingLong) & " + " & Conversion.Str(distLong) & ")"
-                            results = results & " AND "
-                            results = results & "Longitude >= (" & Conversion.Str(workingLong) & " - " & Conversion.Str(distLong) & ")"
-                            results = results & ")"
+                            radiusSQL = "SELECT DISTINCT Latitude, Longitude, PostalCode AS ZipCode, City, Province AS State, AreaCode FROM PostalCodeDatabase WHERE PostalCode <> ''"
+                            radiusSQL = radiusSQL & " AND ("
+                            radiusSQL = radiusSQL & "Longitude <= (" & Conversion.Str(workingLong) & " + " & Conversion.Str(distLong) & ")"
+                            radiusSQL = radiusSQL & " AND "
+                            radiusSQL = radiusSQL & "Longitude >= (" & Conversion.Str(workingLong) & " - " & Conversion.Str(distLong) & ")"
+                            radiusSQL = radiusSQL & ")"
 
-                            results = results & " AND ("
-                            results = results & "Latitude <= (" & Conversion.Str(workingLat) & " + " & Conversion.Str(distLat) & ")"
-                            results = results & " AND "
-                            results = results & "Latitude >= (" & Conversion.Str(workingLat) & " - " & Conversion.Str(distLat) & ")"
-                            results = results & ")"
-                            results = results & " AND Longitude <> 0"
-                            results = results & " AND Latitude <> 0"
-                            results = results & " ORDER BY PostalCode ASC"
+                            radiusSQL = radiusSQL & " AND ("
+                            radiusSQL = radiusSQL & "Latitude <= (" & Conversion.Str(workingLat) & " + " & Conversion.Str(distLat) & ")"
+                            radiusSQL = radiusSQL & " AND "
+                            radiusSQL = radiusSQL & "Latitude >= (" & Conversion.Str(workingLat) & " - " & Conversion.Str(distLat) & ")"
+                            radiusSQL = radiusSQL & ")"
+                            radiusSQL = radiusSQL & " AND Longitude <> 0"
+                            radiusSQL = radiusSQL & " AND Latitude <> 0"
+                            radiusSQL = radiusSQL & " ORDER BY PostalCode ASC"
 
                             Call Me.updateStatus(" ", False)
 
-                            command = New OleDbCommand(results, connRadius)
+                            command = New OleDbCommand(radiusSQL, connRadius)
                             command.CommandType = CommandType.Text
                             command.CommandTimeout = 60
                             Try
@@ -690,7 +689,7 @@ Partial Public Class Form1
                                         tmpCity = readerRadius.Item("City")
                                         tmpState = readerRadius.Item("State")
                                         tmpCounty = ""
-                                        tmpCompleteString = "CA"
+                                        tmpCountry = "CA"
                                         tmpAreaCode = readerRadius.Item("AreaCode")
                                         If doPopulation Then
                                             tmpDistPopulation = 0
@@ -700,7 +699,7 @@ Partial Public Class Form1
 
                                         If (tmpDist >= miles_low And tmpDist <= miles_high) Or tmpDistExists Then
                                             countData = countData + 1
-                                            processCount = processCount + tmpDistPopulation
+                                            populationInRange = populationInRange + tmpDistPopulation
 
                                             If exportDedupCode Then
                                                 For i = 0 To tmpZIPList.Count - 1
@@ -727,7 +726,7 @@ Partial Public Class Form1
                                                         str = str & "," & tmpState
                                                         str = str & "," & tmpAreaCode
                                                         str = str & "," & tmpCounty
-                                                        str = str & "," & tmpCompleteString
+                                                        str = str & "," & tmpCountry
                                                         str = str & "," & FormatNumber(tmpDist, 2, TriState.True, TriState.False, TriState.False)
 
                                                         If doPopulation Then
@@ -772,7 +771,7 @@ Partial Public Class Form1
                                                 str = str & "," & tmpState
                                                 str = str & "," & tmpAreaCode
                                                 str = str & "," & tmpCounty
-                                                str = str & "," & tmpCompleteString
+                                                str = str & "," & tmpCountry
                                                 str = str & "," & FormatNumber(tmpDist, 2, TriState.True, TriState.False, TriState.False)
                                                 If doPopulation Then
                                                     str = str & "," & FormatNumber(tmpDistPopulation, 0, , , TriState.False)

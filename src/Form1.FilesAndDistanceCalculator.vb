@@ -222,16 +222,16 @@ Partial Public Class Form1
             Dim connCA As New OleDbConnection(connCAString)
 
             Dim strSQL As String = ""
-            Dim dbType As String
+            Dim tableName As String
 
             ' 3 selects the business table and 2 the deluxe table. Any other value falls back to
             ' the standard table.
             If dbUSType = 3 Then
-                dbType = "ZipCodeDatabase_DELUXE_BUSINESS"
+                tableName = "ZipCodeDatabase_DELUXE_BUSINESS"
             ElseIf dbUSType = 2 Then
-                dbType = "ZipCodeDatabase_DELUXE"
+                tableName = "ZipCodeDatabase_DELUXE"
             Else
-                dbType = "ZipCodeDatabase_STANDARD"
+                tableName = "ZipCodeDatabase_STANDARD"
             End If
 
             Dim dbLatitude1 As Decimal
@@ -245,7 +245,7 @@ Partial Public Class Form1
                 strSQL = "SELECT TOP 1 * FROM PostalCodeDatabase WHERE PostalCode = ?"
                 dbConnection = connCA
             Else
-                strSQL = "SELECT TOP 1 * FROM " & dbType & " WHERE ZipCode = ?"
+                strSQL = "SELECT TOP 1 * FROM " & tableName & " WHERE ZipCode = ?"
                 dbConnection = connUS
             End If
 
@@ -280,7 +280,7 @@ Partial Public Class Form1
                 strSQL = "SELECT TOP 1 * FROM PostalCodeDatabase WHERE PostalCode = ?"
                 dbConnection = connCA
             Else
-                strSQL = "SELECT TOP 1 * FROM " & dbType & " WHERE ZipCode = ?"
+                strSQL = "SELECT TOP 1 * FROM " & tableName & " WHERE ZipCode = ?"
                 dbConnection = connUS
             End If
 
@@ -307,12 +307,11 @@ Partial Public Class Form1
             End Try
 
             ' Both distances are rounded to two decimals, and the text is then converted to
-            ' Decimal. distance2 holds miles and distance holds kilometres, matching the column
-            ' order below.
-            Dim distance2 As Decimal = FormatNumber(CDbl(DistanceCalc(dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2, "M")), 2, TriState.False, TriState.False)
-            Dim distance As Decimal = FormatNumber(CDbl(DistanceCalc(dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2, "K")), 2, TriState.True, TriState.True, TriState.True)
+            ' Decimal, in the column order below.
+            Dim distanceMiles As Decimal = FormatNumber(CDbl(DistanceCalc(dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2, "M")), 2, TriState.False, TriState.False)
+            Dim distanceKm As Decimal = FormatNumber(CDbl(DistanceCalc(dbLatitude1, dbLongitude1, dbLatitude2, dbLongitude2, "K")), 2, TriState.True, TriState.True, TriState.True)
 
-            ShowDistances({New Object() {zipCode1, zipCode2, distance2, distance}})
+            ShowDistances({New Object() {zipCode1, zipCode2, distanceMiles, distanceKm}})
         End If
     End Sub
 
@@ -348,13 +347,13 @@ Partial Public Class Form1
     End Sub
 
     Private Sub btnDistanceMulti_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDistanceMulti.Click
-        Dim dbType As String
+        Dim tableName As String
         If dbUSType = 3 Then
-            dbType = "ZipCodeDatabase_DELUXE_BUSINESS"
+            tableName = "ZipCodeDatabase_DELUXE_BUSINESS"
         ElseIf dbUSType = 2 Then
-            dbType = "ZipCodeDatabase_DELUXE"
+            tableName = "ZipCodeDatabase_DELUXE"
         Else
-            dbType = "ZipCodeDatabase_STANDARD"
+            tableName = "ZipCodeDatabase_STANDARD"
         End If
 
         Dim rows As New List(Of Object())
@@ -376,9 +375,9 @@ Partial Public Class Form1
                 ElseIf (PostalCodeType(zipCode1) = "CA" Or PostalCodeType(zipCode2) = "CA") And pathCADatabase = "" Then
                     MessageBox.Show("Cannot lookup Canadian Postal Codes. No Canadian Database has been set. Please review your database settings.")
                     Exit For
-                ElseIf Not DistanceLookup(zipCode1, dbType, dbLatitude1, dbLongitude1) Then
+                ElseIf Not DistanceLookup(zipCode1, tableName, dbLatitude1, dbLongitude1) Then
                     MessageBox.Show("From ZIP Code is Invalid: " & line)
-                ElseIf Not DistanceLookup(zipCode2, dbType, dbLatitude2, dbLongitude2) Then
+                ElseIf Not DistanceLookup(zipCode2, tableName, dbLatitude2, dbLongitude2) Then
                     MessageBox.Show("To ZIP Code is Invalid: " & line)
                 Else
                     ' Rounded as the Single Distance Calculator rounds them.
@@ -397,9 +396,9 @@ Partial Public Class Form1
     ''' <summary>
     ''' Reads a code's latitude and longitude from its country's database. False when it is not there.
     ''' </summary>
-    Private Function DistanceLookup(ByVal zipCode As String, ByVal dbType As String, ByRef latitude As Decimal, ByRef longitude As Decimal) As Boolean
+    Private Function DistanceLookup(ByVal zipCode As String, ByVal tableName As String, ByRef latitude As Decimal, ByRef longitude As Decimal) As Boolean
         Dim dbConnection As New OleDbConnection(connUSString)
-        Dim strSQL As String = "SELECT TOP 1 Latitude, Longitude FROM " & dbType & " WHERE ZipCode = ?"
+        Dim strSQL As String = "SELECT TOP 1 Latitude, Longitude FROM " & tableName & " WHERE ZipCode = ?"
         If PostalCodeType(zipCode) = "CA" Then
             dbConnection = New OleDbConnection(connCAString)
             strSQL = "SELECT TOP 1 Latitude, Longitude FROM PostalCodeDatabase WHERE PostalCode = ?"

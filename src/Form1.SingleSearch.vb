@@ -465,7 +465,7 @@ Partial Public Class Form1
         End If
 
         'Search Criteria for CA Postal Codes Database
-        Dim currentCounty2 As String
+        Dim currentPrefix As String
         ' This holds a comma-separated list of prefixes already counted, such as "K1A,K2P,". It
         ' starts as Nothing, and InStr treats Nothing as empty and returns 0, so the first prefix
         ' is always counted.
@@ -519,8 +519,7 @@ Partial Public Class Form1
                             currentPopulation = 0
                             currentHouseholdsPerZipcode = 0
                         End If
-                        ' Canadian rows show an empty county. The prefix is kept separately in
-                        ' currentCounty2.
+                        ' Canadian rows show an empty county. The prefix is kept separately.
                         currentCounty = ""
 
                         ' Canadian rows have no county, so the first three characters of the
@@ -528,7 +527,7 @@ Partial Public Class Form1
                         ' "K1A". Population and dwellings are added to the totals only for the
                         ' first row seen with each prefix, in PostalCode order. Later rows with
                         ' the same prefix still appear in the grid but add nothing to the totals.
-                        currentCounty2 = Mid(currentZipCode, 1, 3)
+                        currentPrefix = Mid(currentZipCode, 1, 3)
                         currentWhitePopulation = 0
                         currentBlackPopulation = 0
                         currentHispanicPopulation = 0
@@ -554,10 +553,10 @@ Partial Public Class Form1
                             ' counted toward the divisor for the averages either.
                             ' The trailing comma is part of the search so that each match lines up
                             ' with a whole stored entry rather than part of a longer run of text.
-                            If InStr(1, countedPrefixes, currentCounty2 & ",") = 0 Then
+                            If InStr(1, countedPrefixes, currentPrefix & ",") = 0 Then
                                 totalPopulation = totalPopulation + currentPopulation
                                 totalHouseholdsPerZipcode = totalHouseholdsPerZipcode + currentHouseholdsPerZipcode
-                                countedPrefixes = countedPrefixes & currentCounty2 & ","
+                                countedPrefixes = countedPrefixes & currentPrefix & ","
                             End If
                             If doPopulation And doDemographics And doBusiness Then
                                 dtZipCodes.Rows.Add(FormatNumber(thisDistance, 2), currentZipCode, currentCity, currentState, currentAreaCode, currentCounty,
