@@ -247,7 +247,6 @@ Partial Public Class Form1
 
     Private Sub btnCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCopy.Click
         CopyDataGrid()
-        CopyDataGrid()
     End Sub
 
     Private Sub btnUSDatabase_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnUSDatabase.Click
@@ -398,11 +397,9 @@ Partial Public Class Form1
         ' below.
         tempExportDir = "" & fldmExportDir.Text
         If tempExportDir <> "" Then
-            Dim tempdir1 As Object
-            tempdir1 = tempExportDir
             ' A trailing backslash is added so file names can be appended directly. For example,
             ' C:\Out becomes C:\Out\ and is written back to the box.
-            If tempdir1.Substring(Len(tempExportDir) - 1, 1) <> "\" Then
+            If tempExportDir.Substring(Len(tempExportDir) - 1, 1) <> "\" Then
                 tempExportDir = tempExportDir & "\"
                 fldmExportDir.Text = tempExportDir
             End If
@@ -412,8 +409,6 @@ Partial Public Class Form1
         ' strictly below the high: 0 and 5 pass, 5 and 5 fail.
         If Not IsNumeric(tempLow) Or Not IsNumeric(tempHigh) Then
             MessageBox.Show("ERROR: The miles must be numeric values.")
-        ElseIf CDbl(tempLow) >= CDbl(tempHigh) Then
-            MessageBox.Show("ERROR: The high miles must be greater than the low miles.")
         ElseIf CDbl(tempLow) >= CDbl(tempHigh) Then
             MessageBox.Show("ERROR: The high miles must be greater than the low miles.")
         ElseIf tempExportDir = "" Then

@@ -282,11 +282,7 @@ Partial Public Class Form1
                 If exportSingleCode And exportZIPOnlyCode Then
                     str = str & "ZIP Code" & vbCrLf
                 Else
-                    If tmpPostalType = "CA" Then
-                        str = str & "From ZIP Code,ZIP Code,City,State,Area Code,County,Country,Distance"
-                    Else
-                        str = str & "From ZIP Code,ZIP Code,City,State,Area Code,County,Country,Distance"
-                    End If
+                    str = str & "From ZIP Code,ZIP Code,City,State,Area Code,County,Country,Distance"
                     If doPopulation Then
                         str = str & ",Population"
                         str = str & ",White Population"
@@ -370,8 +366,6 @@ Partial Public Class Form1
                             ' rely on.
                             If dbUSType = 1 Then
                                 radiusSQL = "SELECT DISTINCT Latitude, Longitude, ZipCode, City, State, County, AreaCode FROM " & tableName & " WHERE ZipCode <> ''"
-                            ElseIf doPopulation Then
-                                radiusSQL = "SELECT DISTINCT * FROM " & tableName & " WHERE ZipCode <> ''"
                             Else
                                 radiusSQL = "SELECT DISTINCT * FROM " & tableName & " WHERE ZipCode <> ''"
                             End If

@@ -141,8 +141,6 @@ Partial Public Class Form1
             command.Dispose()
             conn.Dispose()
             Exit Sub
-        Finally
-
         End Try
         command.Dispose()
 
@@ -297,11 +295,7 @@ Partial Public Class Form1
                         currentCity = reader.Item("City").ToString
                         currentState = reader.Item("State").ToString
                         currentAreaCode = reader.Item("AreaCode").ToString
-                        If dbUSType = 1 Then
-                            currentCounty = reader.Item("County").ToString
-                        Else
-                            currentCounty = reader.Item("County").ToString
-                        End If
+                        currentCounty = reader.Item("County").ToString
                         currentClassificationCode = reader.Item("ClassificationCode").ToString
                         ' allowBusiness reads every figure. allowPopulation reads population and
                         ' demographics and zeroes the four business and delivery counts. Median
@@ -454,13 +448,9 @@ Partial Public Class Form1
 
                         End If
                     End While
-                Else
-
                 End If
             Catch ex As OleDbException
                 MessageBox.Show("Error getting US ZIP Code radius data from the database.")
-            Finally
-
             End Try
         End If
 
@@ -592,14 +582,10 @@ Partial Public Class Form1
                             End If
                         End If
                     End While
-                Else
-
                 End If
 
             Catch ex As OleDbException
                 MessageBox.Show("Error getting CA Postal Code radius data from the database.")
-            Finally
-
             End Try
         End If
 
