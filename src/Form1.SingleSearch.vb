@@ -51,7 +51,7 @@ Partial Public Class Form1
 
         ' Both connection strings are built here because both databases are searched below,
         ' whatever the input type.
-        Dim connString As String = NewDatabaseSetConnectionString(pathCADatabase)
+        Dim connStringCA As String = NewDatabaseSetConnectionString(pathCADatabase)
         Dim dbPostalCodeTableType As String
         ' dbUSType 3 selects the business table and 2 the deluxe table. Any other value falls back
         ' to the standard table.
@@ -70,7 +70,7 @@ Partial Public Class Form1
             SQLQueryCenter = "SELECT TOP 1 Latitude, Longitude, City, Province AS State FROM " & dbPostalCodeTable & " WHERE PostalCode = ?"
             ' This assigns the connectionString field rather than a local variable. The connection
             ' opened next reads it.
-            connectionString = connString
+            connectionString = connStringCA
         Else
             ' The US center is looked up in the table for the configured tier, so the input ZIP
             ' code must exist in that tier's table.
@@ -486,7 +486,7 @@ Partial Public Class Form1
             SQLQuery = SQLQuery & " ORDER BY PostalCode ASC"
             reader.Close()
             conn.Close()
-            conn = New OleDbConnection(connString)
+            conn = New OleDbConnection(connStringCA)
             command = New OleDbCommand(SQLQuery, conn)
             command.CommandType = CommandType.Text
             Try
